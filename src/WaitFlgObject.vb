@@ -1,0 +1,3 @@
+Public Class WaitFlgObject
+  Public Flg As Integer = 0
+End Class
