@@ -109,6 +109,9 @@ Public Class Form1
       Case "GET"
         Try
           sReturn = web_cli.DownloadData(sURL)
+          sReturn = System.Text.Encoding.Default.GetBytes("HTTP/1.0 200 OK" & vbCrLf & _
+                    "Content-Type: " & web_cli.ResponseHeaders("Content-Type") & vbCrLf & _
+                    "Connection: close" & vbCrLf & vbCrLf).Concat(sReturn).ToArray()
           _OutputData("---Webブラウザへ応答（" & sURL & "より返送された内容)---")
         Catch ex As WebException
           _OutputData(ex.Message & vbCrLf)
@@ -174,6 +177,9 @@ Public Class Form1
 
         End If
 
+        sReturn = System.Text.Encoding.Default.GetBytes("HTTP/1.0 200 OK" & vbCrLf & _
+                  "Content-Type: " & web_cli.ResponseHeaders("Content-Type") & vbCrLf & _
+                  "Connection: close" & vbCrLf & vbCrLf).Concat(sReturn).ToArray()
         _OutputData("---Webブラウザへ応答（" & sURL & "より返送された内容)---")
 
       Case Else

@@ -30,6 +30,7 @@ Public Class ProxyFixture
                                 Dim body As String = New StreamReader(ctx.Request.InputStream).ReadToEnd()
                                 Dim answer() As Byte = Encoding.UTF8.GetBytes(ctx.Request.HttpMethod & " " & ctx.Request.RawUrl & vbLf & _
                                                                               ctx.Request.ContentType & vbLf & body)
+                                ctx.Response.ContentType = "text/plain"
                                 ctx.Response.OutputStream.Write(answer, 0, answer.Length)
                                 ctx.Response.Close()
                               Loop
@@ -79,6 +80,7 @@ Public Class ProxyTests
   Implements IClassFixture(Of ProxyFixture)
 
   Private Proxy As ProxyFixture
+  Private Const OkHead As String = "HTTP/1.0 200 OK" & vbCrLf & "Content-Type: text/plain" & vbCrLf & "Connection: close" & vbCrLf & vbCrLf
 
   Public Sub New(ByVal fixture As ProxyFixture)
     Proxy = fixture
@@ -98,14 +100,16 @@ Public Class ProxyTests
   <Fact()> Public Sub GetReturnsUpstreamPageAndLogsIt()
     For Each path As String In {"one", "two/page.html"}
       Dim url As String = Proxy.UpstreamUrl & path
-      Assert.Equal("GET /" & path & vbLf & vbLf, Proxy.Ask("GET", url))
+      Assert.Equal(OkHead & "GET /" & path & vbLf & vbLf, Proxy.Ask("GET", url))
       Assert.Contains("GET " & url & " HTTP/1.1", Proxy.Log())
       Assert.Contains("---Webブラウザへ応答（" & url & "より返送された内容)---", Proxy.Log())
     Next
   End Sub
 
   <Fact()> Public Sub PostForwardsDecodedFormFields()
-    Dim answer() As String = Proxy.Ask("POST", Proxy.UpstreamUrl & "form", "a=1&b=x%20y").Split(vbLf(0))
+    Dim reply As String = Proxy.Ask("POST", Proxy.UpstreamUrl & "form", "a=1&b=x%20y")
+    Assert.StartsWith(OkHead, reply)
+    Dim answer() As String = reply.Substring(OkHead.Length).Split(vbLf(0))
     Assert.Equal("POST /form", answer(0))
     Assert.StartsWith("application/x-www-form-urlencoded", answer(1))
     Dim fields As Specialized.NameValueCollection = HttpUtility.ParseQueryString(answer(2))
