@@ -67,6 +67,8 @@ Public Class Form1
   Private Sub AppCallbackReceive(ByVal state As StateObject, ByVal bytesRead As Integer)
 
     Dim iStartPos As Integer
+    Dim iLengthPos As Integer
+    Dim iBodyLength As Integer
 
     Dim send_buf() As Byte
 
@@ -75,7 +77,13 @@ Public Class Form1
 
     state.sb.Append(System.Text.Encoding.Default.GetString(state.buffer, 0, bytesRead))
     iStartPos = InStr(state.sb.ToString, vbCrLf & vbCrLf)
-    If iStartPos > 0 Then
+    'ボディはヘッダのContent-Lengthの分まで受信してから処理する
+    iLengthPos = InStr(1, state.sb.ToString, vbCrLf & "Content-Length:", CompareMethod.Text)
+    If iLengthPos > 0 AndAlso iLengthPos < iStartPos Then
+      iBodyLength = Val(Mid(state.sb.ToString, iLengthPos + 17))
+    End If
+    If iStartPos > 0 AndAlso _
+       System.Text.Encoding.Default.GetByteCount(Mid(state.sb.ToString, iStartPos + 4)) >= iBodyLength Then
       send_buf = GetSendData(state.sb.ToString, state.web_client)
       _SendOne(SocketHandler, send_buf)
       state.sb.Remove(0, state.sb.Length)

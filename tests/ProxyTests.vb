@@ -61,16 +61,21 @@ Public Class ProxyFixture
     Return OnForm(Function() Form.Controls("txtList").Text)
   End Function
 
-  'ブラウザ役: プロキシに要求を送り、切断されるまで読む
-  Public Function Ask(ByVal method As String, ByVal url As String, Optional ByVal body As String = "") As String
+  'ブラウザ役: プロキシに要求を送り（later ならボディは遅れて送る）、切断されるまで読む
+  Public Function Ask(ByVal method As String, ByVal url As String, Optional ByVal body As String = "", _
+                      Optional ByVal later As Boolean = False) As String
     Using client As New TcpClient(ProxyAddress, ProxyPort)
       Dim stream As NetworkStream = client.GetStream()
       stream.ReadTimeout = 30000
       Dim request() As Byte = Encoding.UTF8.GetBytes(method & " " & url & " HTTP/1.1" & vbCrLf & _
                                                      "Host: " & New Uri(url).Authority & vbCrLf & _
                                                      "Content-Type: application/x-www-form-urlencoded" & vbCrLf & _
-                                                     "Content-Length: " & body.Length & vbCrLf & vbCrLf & body)
+                                                     "Content-Length: " & body.Length & vbCrLf & vbCrLf & If(later, "", body))
       stream.Write(request, 0, request.Length)
+      If later Then
+        Thread.Sleep(500)
+        stream.Write(Encoding.UTF8.GetBytes(body), 0, body.Length)
+      End If
       Return New StreamReader(stream, Encoding.Default).ReadToEnd()
     End Using
   End Function
@@ -107,15 +112,17 @@ Public Class ProxyTests
   End Sub
 
   <Fact()> Public Sub PostForwardsDecodedFormFields()
-    Dim reply As String = Proxy.Ask("POST", Proxy.UpstreamUrl & "form", "a=1&b=x%20y")
-    Assert.StartsWith(OkHead, reply)
-    Dim answer() As String = reply.Substring(OkHead.Length).Split(vbLf(0))
-    Assert.Equal("POST /form", answer(0))
-    Assert.StartsWith("application/x-www-form-urlencoded", answer(1))
-    Dim fields As Specialized.NameValueCollection = HttpUtility.ParseQueryString(answer(2))
-    Assert.Equal({"a", "b"}, fields.AllKeys)
-    Assert.Equal("1", fields("a"))
-    Assert.Equal("x y", fields("b"))
+    For Each later As Boolean In {False, True}
+      Dim reply As String = Proxy.Ask("POST", Proxy.UpstreamUrl & "form", "a=1&b=x%20y", later)
+      Assert.StartsWith(OkHead, reply)
+      Dim answer() As String = reply.Substring(OkHead.Length).Split(vbLf(0))
+      Assert.Equal("POST /form", answer(0))
+      Assert.StartsWith("application/x-www-form-urlencoded", answer(1))
+      Dim fields As Specialized.NameValueCollection = HttpUtility.ParseQueryString(answer(2))
+      Assert.Equal({"a", "b"}, fields.AllKeys)
+      Assert.Equal("1", fields("a"))
+      Assert.Equal("x y", fields("b"))
+    Next
   End Sub
 
   <Fact()> Public Sub OtherMethodGets501()
