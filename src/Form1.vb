@@ -273,6 +273,9 @@ Public Class Form1
       If _TimeOutCheckType <> cNoCheck Then
         TimeSet(SocketHandler)
       End If
+    Else
+      'クライアントが切断した
+      _DisconnectionUser(SocketHandler)
     End If
   End Sub
 
@@ -341,7 +344,11 @@ Public Class Form1
 
     'ユーザーから接続を切る 
     'シャットダウン処理を行っておく
-    SocketHandler.Shutdown(SocketShutdown.Both)
+    '（リセットされた接続はシャットダウンできないので、そのまま閉じる）
+    Try
+      SocketHandler.Shutdown(SocketShutdown.Both)
+    Catch ex As SocketException
+    End Try
     'あらゆるアクセスを拒否
     SocketHandler.Close()
   End Sub

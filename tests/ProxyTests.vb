@@ -99,6 +99,10 @@ Public Class ProxyTests
     Assert.False(Proxy.OnForm(Function() Proxy.Form.Controls("btnStart").Enabled))
     Using client As New TcpClient(addresses(0), Proxy.ProxyPort)
       Assert.True(client.Connected)
+      '何も送らずに切断したクライアントは、プロキシからも切断される
+      client.Client.Shutdown(SocketShutdown.Send)
+      client.GetStream().ReadTimeout = 10000
+      Assert.Equal(0, client.GetStream().Read(New Byte(0) {}, 0, 1))
     End Using
   End Sub
 
