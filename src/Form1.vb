@@ -288,13 +288,15 @@ Public Class Form1
       SocketHandler.BeginSend(byteData, 0, byteData.Length, SocketFlags.None, _
                               AddressOf CallbackSend, SocketHandler)
     Catch ex As Exception
-      For i = 0 To ClientAccesses.Count - 1
-        If Me.ClientAccesses(i) Is SocketHandler Then
-          'エラー発生時はそのユーザーは切断されたとみなし、切断処理
-          RemoveUser(i)
-          Exit For
-        End If
-      Next
+      SyncLock ClientAccesses
+        For i = 0 To ClientAccesses.Count - 1
+          If Me.ClientAccesses(i) Is SocketHandler Then
+            'エラー発生時はそのユーザーは切断されたとみなし、切断処理
+            RemoveUser(i)
+            Exit For
+          End If
+        Next
+      End SyncLock
     End Try
   End Sub
 
@@ -332,13 +334,15 @@ Public Class Form1
   Private Sub _DisconnectionUser(ByVal SocketHandler As Socket)
     'ユーザーのインデックスを検索
     Dim i As Integer
-    For i = 0 To ClientAccesses.Count - 1
-      If Me.ClientAccesses(i) Is SocketHandler Then
-        '一致するユーザーを切断する
-        RemoveUser(i)
-        Exit For
-      End If
-    Next
+    SyncLock ClientAccesses
+      For i = 0 To ClientAccesses.Count - 1
+        If Me.ClientAccesses(i) Is SocketHandler Then
+          '一致するユーザーを切断する
+          RemoveUser(i)
+          Exit For
+        End If
+      Next
+    End SyncLock
 
     AppDisconnectionUser(SocketHandler)
 
@@ -382,10 +386,12 @@ Public Class Form1
     'クロスなスレッドを内部で呼んでいると怒られます
     Dim s As Socket = ar.AsyncState.EndAccept(ar)
     '接続情報保存
-    ClientAccesses.Add(s)
-    '一人分のデータを確保（２人目なら２確保）
-    ReDim Preserve Time_ClientAccesses(ClientAccesses.Count)
-    Time_ClientAccesses(ClientAccesses.Count - 1) = Date.Now
+    SyncLock ClientAccesses
+      ClientAccesses.Add(s)
+      '一人分のデータを確保（２人目なら２確保）
+      ReDim Preserve Time_ClientAccesses(ClientAccesses.Count)
+      Time_ClientAccesses(ClientAccesses.Count - 1) = Date.Now
+    End SyncLock
     AppCallbackAccept(s)
     'Acceptの継続
     SocketListener.BeginAccept(AddressOf CallbackAccept, SocketListener)
