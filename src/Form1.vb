@@ -121,7 +121,7 @@ Public Class Form1
                     "Content-Type: " & web_cli.ResponseHeaders("Content-Type") & vbCrLf & _
                     "Connection: close" & vbCrLf & vbCrLf).Concat(sReturn).ToArray()
           _OutputData("---Webブラウザへ応答（" & sURL & "より返送された内容)---")
-        Catch ex As WebException
+        Catch ex As Exception
           _OutputData(ex.Message & vbCrLf)
           sReturn = System.Text.Encoding.Default.GetBytes( _
               "HTTP/1.0 500" & vbCrLf & _
@@ -162,7 +162,7 @@ Public Class Form1
 
           Try
             sReturn = web_cli.UploadValues(sURL, "POST", myPostData)
-          Catch ex As WebException
+          Catch ex As Exception
             _OutputData(ex.Message & vbCrLf)
             sReturn = System.Text.Encoding.Default.GetBytes( _
                       "HTTP/1.0 500" & vbCrLf & _
@@ -174,7 +174,7 @@ Public Class Form1
         Else
           Try
             sReturn = web_cli.DownloadData(sURL)
-          Catch ex As WebException
+          Catch ex As Exception
             _OutputData(ex.Message & vbCrLf)
             sReturn = System.Text.Encoding.Default.GetBytes( _
                       "HTTP/1.0 500" & vbCrLf & _

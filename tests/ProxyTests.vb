@@ -68,7 +68,7 @@ Public Class ProxyFixture
       Dim stream As NetworkStream = client.GetStream()
       stream.ReadTimeout = 30000
       Dim request() As Byte = Encoding.UTF8.GetBytes(method & " " & url & " HTTP/1.1" & vbCrLf & _
-                                                     "Host: " & New Uri(url).Authority & vbCrLf & _
+                                                     "Host: " & ProxyAddress & vbCrLf & _
                                                      "Content-Type: application/x-www-form-urlencoded" & vbCrLf & _
                                                      "Content-Length: " & body.Length & vbCrLf & vbCrLf & If(later, "", body))
       stream.Write(request, 0, request.Length)
@@ -136,13 +136,15 @@ Public Class ProxyTests
   End Sub
 
   <Fact()> Public Sub UnreachableUpstreamGets500ForGetAndPost()
-    Dim url As String = "http://127.0.0.1:" & ProxyFixture.FreePort() & "/"
-    For Each method As String In {"GET", "POST"}
-      Dim answer As String = Proxy.Ask(method, url, "a=1")
-      Assert.StartsWith("HTTP/1.0 500", answer)
-      Dim message As String = answer.Substring(answer.IndexOf("<body>") + 6).Replace("</body></html>", "")
-      Assert.NotEmpty(message)
-      Assert.Contains(message, Proxy.Log())
+    'プロキシ宛てでない要求（URLに http:// がない）も 500
+    For Each target As String In {"http://127.0.0.1:" & ProxyFixture.FreePort() & "/", "/"}
+      For Each method As String In {"GET", "POST"}
+        Dim answer As String = Proxy.Ask(method, target, "a=1")
+        Assert.StartsWith("HTTP/1.0 500", answer)
+        Dim message As String = answer.Substring(answer.IndexOf("<body>") + 6).Replace("</body></html>", "")
+        Assert.NotEmpty(message)
+        Assert.Contains(message, Proxy.Log())
+      Next
     Next
   End Sub
 
