@@ -240,8 +240,10 @@ Public Class Form1
   'データを表示する処理
   '-------------------------------------------------------------------------------
   Private Sub _OutputData(ByVal strDisp As String)
-    DispDataBuf = strDisp
-    Me.Invoke(New AsyncServerDelegate(AddressOf AppOutputData))
+    SyncLock Me
+      DispDataBuf = strDisp
+      Me.Invoke(New AsyncServerDelegate(AddressOf AppOutputData))
+    End SyncLock
   End Sub
 
   '-------------------------------------------------------------------------------
@@ -297,6 +299,7 @@ Public Class Form1
           End If
         Next
       End SyncLock
+      SocketHandler.Close()
     End Try
   End Sub
 
@@ -315,6 +318,7 @@ Public Class Form1
         ClientSocket.BeginSend(byteData, 0, byteData.Length, SocketFlags.None, _
                                AddressOf CallbackSend, ClientSocket)
       Catch ex As Exception
+        ClientSocket.Close()
         ReDim Preserve aryFlg(UBound(aryFlg) + 1)
         aryFlg(UBound(aryFlg)) = i
       End Try
@@ -410,7 +414,7 @@ Public Class Form1
   Private Sub RemoveUser(ByVal uIndex As Integer)
     'Socketを削除し、以降ユーザ数であわないユーザから上へずらす
     Dim i As Integer
-    For i = uIndex + 1 To ClientAccesses.Count - 1
+    For i = uIndex To ClientAccesses.Count - 2
       Time_ClientAccesses(i) = Time_ClientAccesses(i + 1)
     Next
     ClientAccesses.RemoveAt(uIndex)
@@ -438,7 +442,7 @@ Public Class Form1
     Dim i As Integer
     For i = 0 To ClientAccesses.Count - 1
       If Me.ClientAccesses(i) Is SocketHandler Then
-        Time_ClientAccesses(i + 1) = Now
+        Time_ClientAccesses(i) = Now
         Exit For
       End If
     Next
