@@ -427,7 +427,11 @@ Public Class Form1
     Dim length As Integer
     'delegate化しておかないとスレッドセーフでない為
     'クロスなスレッドを内部で呼んでいると怒られます
-    length = ar.AsyncState.EndSend(ar)
+    Try
+      length = ar.AsyncState.EndSend(ar)
+    Catch ex As SocketException
+      'ブラウザが受信を中断した（接続のリセット）ときも、切断処理に進む
+    End Try
     If _TimeOutCheckType <> cNoCheck Then
       TimeSet(CType(ar.AsyncState, Socket))
     End If
