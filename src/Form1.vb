@@ -117,9 +117,7 @@ Public Class Form1
       Case "GET"
         Try
           sReturn = web_cli.DownloadData(sURL)
-          sReturn = System.Text.Encoding.Default.GetBytes("HTTP/1.0 200 OK" & vbCrLf & _
-                    "Content-Type: " & web_cli.ResponseHeaders("Content-Type") & vbCrLf & _
-                    "Connection: close" & vbCrLf & vbCrLf).Concat(sReturn).ToArray()
+          sReturn = AddOkHeader(sReturn, web_cli)
           _OutputData("---Webブラウザへ応答（" & sURL & "より返送された内容)---")
         Catch ex As Exception
           _OutputData(ex.Message & vbCrLf)
@@ -185,9 +183,7 @@ Public Class Form1
 
         End If
 
-        sReturn = System.Text.Encoding.Default.GetBytes("HTTP/1.0 200 OK" & vbCrLf & _
-                  "Content-Type: " & web_cli.ResponseHeaders("Content-Type") & vbCrLf & _
-                  "Connection: close" & vbCrLf & vbCrLf).Concat(sReturn).ToArray()
+        sReturn = AddOkHeader(sReturn, web_cli)
         _OutputData("---Webブラウザへ応答（" & sURL & "より返送された内容)---")
 
       Case Else
@@ -199,6 +195,15 @@ Public Class Form1
 
     Return sReturn
 
+  End Function
+
+  '-------------------------------------------------------------------------------
+  '上流から返送された内容の前に、ブラウザへの応答行とヘッダを付ける
+  '-------------------------------------------------------------------------------
+  Private Function AddOkHeader(ByVal body() As Byte, ByVal web_cli As WebClient) As Byte()
+    Return System.Text.Encoding.Default.GetBytes("HTTP/1.0 200 OK" & vbCrLf & _
+           "Content-Type: " & web_cli.ResponseHeaders("Content-Type") & vbCrLf & _
+           "Connection: close" & vbCrLf & vbCrLf).Concat(body).ToArray()
   End Function
 
   '-------------------------------------------------------------------------------
