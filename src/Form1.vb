@@ -89,7 +89,7 @@ Public Class Form1
       state.sb.Remove(0, state.sb.Length)
     Else
       'データの終わりまでバッファに詰め込む
-      SocketHandler.BeginReceive(state.buffer, 0, 1024, SocketFlags.None, AddressOf CallbackReceive, state)
+      SocketHandler.BeginReceive(state.buffer, 0, _buffer_size, SocketFlags.None, AddressOf CallbackReceive, state)
     End If
 
   End Sub
