@@ -97,7 +97,7 @@ Public Class Form1
   Private Function GetSendData(ByVal strBuf As String, ByVal web_cli As WebClient) As Byte()
     Dim sReturn() As Byte
     Dim iStartPos As Integer
-    Dim sPostboby As String
+    Dim sPostBody As String
 
     _OutputData("---Webブラウザから受信した要求---" & vbCrLf & _
                  strBuf)
@@ -136,23 +136,23 @@ Public Class Form1
         'ヘッダ部とPOSTの属性部を分割
         iStartPos = InStr(strBuf, vbCrLf & vbCrLf)
         If iStartPos > 0 Then
-          sPostboby = Mid(strBuf, iStartPos + 4)
+          sPostBody = Mid(strBuf, iStartPos + 4)
 
           '最初の"="サインの位置を検索
-          iPostVariableEnd = InStr(sPostboby, "=")
+          iPostVariableEnd = InStr(sPostBody, "=")
 
           Do While iPostVariableEnd > 0
-            If InStr(sPostboby, "&") > 0 Then
+            If InStr(sPostBody, "&") > 0 Then
               'Key:第一引数 Value:第二引数を２連のポスト引数に追加
-              myPostData.Add(Mid(sPostboby, 1, iPostVariableEnd - 1), _
-                                    System.Web.HttpUtility.UrlDecode(Mid(sPostboby, iPostVariableEnd + 1, _
-                                    InStr(sPostboby, "&") - iPostVariableEnd - 1)))
-              sPostboby = Mid(sPostboby, InStr(sPostboby, "&") + 1)
-              iPostVariableEnd = InStr(sPostboby, "=")
+              myPostData.Add(Mid(sPostBody, 1, iPostVariableEnd - 1), _
+                                    System.Web.HttpUtility.UrlDecode(Mid(sPostBody, iPostVariableEnd + 1, _
+                                    InStr(sPostBody, "&") - iPostVariableEnd - 1)))
+              sPostBody = Mid(sPostBody, InStr(sPostBody, "&") + 1)
+              iPostVariableEnd = InStr(sPostBody, "=")
             Else
               'Key:第一引数 Value:第二引数を２連のポスト引数に追加して終了
-              myPostData.Add(Mid(sPostboby, 1, iPostVariableEnd - 1), _
-                             System.Web.HttpUtility.UrlDecode(Mid(sPostboby, iPostVariableEnd + 1)))
+              myPostData.Add(Mid(sPostBody, 1, iPostVariableEnd - 1), _
+                             System.Web.HttpUtility.UrlDecode(Mid(sPostBody, iPostVariableEnd + 1)))
               iPostVariableEnd = 0
             End If
           Loop
