@@ -429,11 +429,10 @@ Public Class Form1
   'データ送信成功時コールバック
   '-------------------------------------------------------------------------------
   Private Sub CallbackSend(ByVal ar As IAsyncResult)
-    Dim length As Integer
     'delegate化しておかないとスレッドセーフでない為
     'クロスなスレッドを内部で呼んでいると怒られます
     Try
-      length = ar.AsyncState.EndSend(ar)
+      ar.AsyncState.EndSend(ar)
     Catch ex As SocketException
       'ブラウザが受信を中断した（接続のリセット）ときも、切断処理に進む
     End Try
